@@ -1,0 +1,277 @@
+Module MainModule
+    Friend noGUI As Boolean
+    Friend mainForm As InputForm
+    Friend Const ATTACH_PARENT_PROCESS As Int32 = -1
+
+    Declare Function AttachConsole Lib "kernel32.dll" (ByVal dwProcessId As Int32) As Boolean
+    <STAThread()> _
+    Sub main()
+        ' This sends console output to the parent command prompt when started from one. The return
+        ' value is ignored, so a launch without a console still runs.
+        AttachConsole(ATTACH_PARENT_PROCESS)
+
+        Console.WriteLine(vbNewLine & "AZTImporter")
+        Console.WriteLine("Example University")
+        Console.WriteLine("Version: " & My.Application.Info.Version.ToString)
+        Dim args() As String = Environment.GetCommandLineArgs
+        'First element is the path to the running code so only interested in any subsequent elements
+        If args.Length = 3 Then
+            'Completely noGUI - no alerts anymore, just write to console
+            Dim SHPPath, AATPath As String
+
+            Try
+                SHPPath = args.GetValue(1)
+                AATPath = args.GetValue(2)
+            Catch ex As Exception
+                Console.WriteLine("Error handling the command line arguments: " & ex.Message)
+                Exit Sub
+            End Try
+
+            noGUI = True
+
+            RunProcess(SHPPath, AATPath)
+        Else
+            If args.Length > 1 Then
+                Console.WriteLine("Incorrect number of command line arguments - expecting 2" & vbNewLine & "Expecting AZTImport.exe SHPFile AATFile")
+                Console.WriteLine("Starting GUI")
+            End If
+            noGUI = False
+            mainForm = New InputForm
+            Application.Run(mainForm)
+        End If
+
+    End Sub
+
+    Sub RunProcess(ByVal SHPFilePath As String, ByVal AATFilePath As String)
+        Dim AATWriter As IO.StreamWriter = Nothing
+        Dim PATWriter As IO.StreamWriter = Nothing
+        Try
+            'Checks
+            If Not (IO.File.Exists(SHPFilePath)) Then
+                ShowAlert("Can't find the input SHP file: " & SHPFilePath)
+                Exit Sub
+            ElseIf Not IO.Directory.Exists(IO.Path.GetDirectoryName(AATFilePath)) Then
+                ShowAlert("The output directory: " & IO.Path.GetDirectoryName(AATFilePath) & " does not exist")
+                Exit Sub
+            ElseIf IO.Path.GetExtension(AATFilePath) <> ".aat" Then
+                ShowAlert("The file: " & AATFilePath & " does not have an AAT extension")
+                Exit Sub
+            End If
+
+            'Operates on a single shape file
+            Dim SHPReader As New GisSharpBlog.NetTopologySuite.IO.ShapefileReader(SHPFilePath)
+            ' The writer is opened before the geometry check, so the rejection path must close it.
+            AATWriter = New IO.StreamWriter(AATFilePath)
+
+            If SHPReader.Header.ShapeType <> GisSharpBlog.NetTopologySuite.IO.ShapeGeometryType.Polygon And _
+                SHPReader.Header.ShapeType <> GisSharpBlog.NetTopologySuite.IO.ShapeGeometryType.PolygonM And _
+                 SHPReader.Header.ShapeType <> GisSharpBlog.NetTopologySuite.IO.ShapeGeometryType.PolygonZ And _
+                  SHPReader.Header.ShapeType <> GisSharpBlog.NetTopologySuite.IO.ShapeGeometryType.PolygonZM Then
+
+                ShowAlert("Expecting a shapefile with a polygon geometry")
+                AATWriter.Close()
+                Exit Sub
+            End If
+
+            Dim shapes As GeoAPI.Geometries.IGeometryCollection = SHPReader.ReadAll
+            Dim ShapeCount As Integer = shapes.Count
+            Dim startTime As Date
+
+            startTime = Now
+
+            Dim i As Integer
+            'Calculate bounding box areas
+            UpdateStatus("Calculating MBRs")
+            Dim MBRs(ShapeCount - 1) As GeoAPI.Geometries.IGeometry
+            Dim Boundaries(ShapeCount - 1) As GeoAPI.Geometries.IGeometry
+            Dim MBRAreas(ShapeCount - 1) As Double
+
+            For i = 0 To ShapeCount - 1
+                MBRAreas(i) = shapes.Geometries(i).Area
+                MBRs(i) = shapes.Geometries(i).Envelope()
+                Boundaries(i) = shapes.Geometries(i).Boundary
+            Next
+
+            ' From here on shapes holds boundary lines, not polygons. Intersection gives the
+            ' shared border and Length gives the perimeter. Areas must be taken before this line.
+            shapes = New GisSharpBlog.NetTopologySuite.Geometries.GeometryCollection(Boundaries)
+
+            'Create an MBR collection for use later
+            Dim mbrShps As New GisSharpBlog.NetTopologySuite.Geometries.GeometryCollection(MBRs)
+
+            ReDim MBRs(0)
+            ReDim Boundaries(0)
+
+            Dim Perimeter, BoundaryLen As Double
+
+            Dim j, q As Long
+            Dim p As Integer
+            Dim intersects As GeoAPI.Geometries.IGeometry
+            Dim MBRIntersect As Double
+            Dim BoundaryDic As New Generic.Dictionary(Of Integer, Generic.Dictionary(Of Integer, Double))
+
+            'Calculate contiguities
+            UpdateStatus("Calculating Contiguity (AAT file)")
+            For j = 0 To ShapeCount - 1
+                Perimeter = 0
+                UpdateStatus("Processing poly " & CStr(j + 1) & " of " & CStr(ShapeCount))
+
+                For q = 0 To ShapeCount - 1
+                    ' Double.MinValue means no shared border, and -1 means the bounding boxes
+                    ' overlap but the borders do not meet. The >= 0 test below drops both.
+                    MBRIntersect = Double.MinValue
+
+                    ' The pair key is always ordered smaller index, then larger, so both visits of
+                    ' a pair find the same dictionary entry.
+                    If j < q Then
+                        p = CInt(j)
+                        i = CInt(q)
+                    Else
+                        p = CInt(q)
+                        i = CInt(j)
+                    End If
+
+                    ' A pair with j > q was measured earlier, when the outer loop was at q, and
+                    ' stored under the smaller index first. Reading it back lets zone j's
+                    ' perimeter include that shared border without intersecting again.
+                    If j > q Then
+                        'Can't just reuse the 'intersect' value later, we need to check whether it needs to be stored
+                        'in the dictionary. Also we want to check whether it is stored already
+                        If BoundaryDic.ContainsKey(p) Then
+                            If BoundaryDic.Item(p).ContainsKey(i) Then
+                                MBRIntersect = BoundaryDic.Item(p).Item(i)
+                            End If
+                        End If
+
+                    ElseIf j <> q Then
+                        ' The cheap bounding-box test skips the exact intersection for zones that
+                        ' cannot touch.
+                        If mbrShps.Geometries(j).Intersects(mbrShps.Geometries(q)) Then
+                            intersects = shapes.Geometries(j).Intersection(shapes.Geometries(q))
+                            If intersects.IsEmpty Then
+                                MBRIntersect = -1
+                            Else
+                                MBRIntersect = intersects.Length
+                            End If
+
+                            'Store in dictionary
+                            If Not BoundaryDic.ContainsKey(p) Then
+                                BoundaryDic.Add(p, New Generic.Dictionary(Of Integer, Double))
+                            End If
+                            BoundaryDic.Item(p).Add(i, MBRIntersect)
+                        End If
+
+                    End If
+
+                    If (MBRIntersect >= 0) Then
+                        Perimeter = Perimeter + MBRIntersect
+
+                        ' Each pair is written once, with the smaller id first, though it counts
+                        ' toward both zones' perimeters.
+                        If j < q Then
+                            AATWriter.WriteLine(CStr(j) & "," & CStr(q) & "," & CStr(MBRIntersect))
+                        End If
+                    End If
+
+                Next q
+
+                ' The outer edge is the perimeter minus all shared borders. For example, a
+                ' perimeter of 100 with 60 shared gives 40, written against neighbour id
+                ' ShapeCount.
+                BoundaryLen = shapes.Geometries(j).Length - Perimeter
+
+                ' Leftovers under 0.001% of the perimeter are treated as rounding and skipped. A
+                ' perimeter of 1000 needs more than 0.01 to be written.
+                If BoundaryLen > 0 AndAlso (BoundaryLen / shapes.Geometries(j).Length) > 0.00001 Then
+                    AATWriter.WriteLine(CStr(j) & "," & CStr(ShapeCount) & "," & CStr(BoundaryLen))
+                End If
+
+            Next j
+
+            AATWriter.Close()
+
+            'Write the PAT file
+            UpdateStatus("Processing attributes (PAT file)")
+
+            Dim dbfPath As String = IO.Path.ChangeExtension(SHPFilePath, "dbf")
+            If Not IO.File.Exists(dbfPath) Then
+                ShowAlert("Can't find the input DBF attribute file: " & dbfPath)
+                Exit Sub
+            End If
+
+            Dim DBFreader As New GisSharpBlog.NetTopologySuite.IO.DbaseFileReader(dbfPath)
+            Dim patPath As String = IO.Path.ChangeExtension(AATFilePath, "pat")
+            PATWriter = New IO.StreamWriter(patPath)
+
+            Dim header As String = "AZM_ID,"
+
+            'Get the headers
+            For Each f As GisSharpBlog.NetTopologySuite.IO.DbaseFieldDescriptor In DBFreader.GetHeader.Fields
+                header = header & f.Name & ","
+            Next
+            header = header & "AZM_Area"
+            PATWriter.WriteLine(header)
+
+            Dim row As ArrayList
+            Dim col As String
+            Dim rowCount As Integer = 0
+
+            For Each row In DBFreader
+                header = CStr(rowCount) & ","
+                For Each col In row
+                    header = header & col & ","
+                Next
+                ' rowCount indexes the shape areas, so DBF rows must be in the same order as the
+                ' shapes. Extra DBF rows throw, and the error is reported by the catch below.
+                header = header & CStr(MBRAreas(rowCount))
+                PATWriter.WriteLine(header)
+                rowCount = rowCount + 1
+            Next
+
+            ' The final record has id ShapeCount, matching the outside zone in the AAT file. It
+            ' has empty strings for character fields, 0 for other fields, and area -1.
+            header = CStr(ShapeCount) & ","
+            Dim m As Integer
+            For m = 1 To DBFreader.GetHeader.NumFields
+                If DBFreader.GetHeader.Fields(m - 1).DbaseType = "C" Then
+                    header = header & """" & """" & ","
+                Else
+                    header = header & "0,"
+                End If
+            Next
+
+            header = header & "-1"
+            PATWriter.WriteLine(header)
+
+            PATWriter.Close()
+
+            UpdateStatus("Completed. Time elapsed: " & CStr(Now.Subtract(startTime).TotalSeconds) & " sec")
+        Catch ex As Exception
+            ShowAlert("Error during processing: " & ex.Message)
+            ' The writers are closed here so an error still releases the output files.
+            If AATWriter Is Nothing = False Then AATWriter.Close()
+            If PATWriter Is Nothing = False Then PATWriter.Close()
+        End Try
+    End Sub
+
+
+    Sub UpdateStatus(ByVal StatusText As String)
+        If noGUI Then
+            Console.WriteLine(StatusText)
+        Else
+            mainForm.lblStatusText.Text = StatusText
+            ' The work runs on the UI thread, so this lets the label repaint between steps.
+            Application.DoEvents()
+        End If
+    End Sub
+
+    Sub ShowAlert(ByVal Message As String)
+        If noGUI Then
+            Console.WriteLine(vbNewLine & Message & vbNewLine)
+        Else
+            MsgBox(Message)
+        End If
+    End Sub
+
+
+End Module
