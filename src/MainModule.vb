@@ -50,10 +50,10 @@ Module MainModule
             If Not (IO.File.Exists(SHPFilePath)) Then
                 ShowAlert("Can't find the input SHP file: " & SHPFilePath)
                 Exit Sub
-            ElseIf Not IO.Directory.Exists(IO.Path.GetDirectoryName(AATFilePath)) Then
-                ShowAlert("The output directory: " & IO.Path.GetDirectoryName(AATFilePath) & " does not exist")
+            ElseIf Not IO.Directory.Exists(IO.Path.GetDirectoryName(IO.Path.GetFullPath(AATFilePath))) Then
+                ShowAlert("The output directory: " & IO.Path.GetDirectoryName(IO.Path.GetFullPath(AATFilePath)) & " does not exist")
                 Exit Sub
-            ElseIf IO.Path.GetExtension(AATFilePath) <> ".aat" Then
+            ElseIf IO.Path.GetExtension(AATFilePath).ToLower <> ".aat" Then
                 ShowAlert("The file: " & AATFilePath & " does not have an AAT extension")
                 Exit Sub
             End If
@@ -219,6 +219,8 @@ Module MainModule
             For Each row In DBFreader
                 header = CStr(rowCount) & ","
                 For Each col In row
+                    ' A value holding a comma is quoted, so it stays one column.
+                    If InStr(col, ",") > 0 Then col = """" & col.Replace("""", """""") & """"
                     header = header & col & ","
                 Next
                 ' rowCount indexes the shape areas, so DBF rows must be in the same order as the

@@ -5,7 +5,7 @@ Public Class ConversionTests
 
     ''' <summary>Writes a shapefile of the geometries, each with a NAME and a POP field.</summary>
     Private Function WriteShapefile(ByVal name As String, ByVal ParamArray shapes As Geometry()) As String
-        Dim names = {"west", "east", "north", "island"}
+        Dim names = {"west", "east", "north, upper", "island"}
         Dim pops = {120, 80, 45, 7}
         Dim shpPath = Path.Combine(folder, name & ".shp")
         Shapefile.WriteAllFeatures(shapes.Select(Function(shape, i) New Feature(shape, New AttributesTable From {{"NAME", names(i)}, {"POP", pops(i)}})), shpPath)
@@ -29,12 +29,13 @@ Public Class ConversionTests
 
     <Fact>
     Public Sub ConversionWritesContiguitiesAndAttributes()
-        Dim aatPath = Path.Combine(folder, "grid.aat")
+        Dim shpPath = WriteGrid()
+        Directory.SetCurrentDirectory(folder)
 
-        Assert.Contains("Completed. Time elapsed: ", RunFromCommandLine(WriteGrid(), aatPath))
+        Assert.Contains("Completed. Time elapsed: ", RunFromCommandLine(shpPath, "grid.aat"))
 
-        Assert.Equal({"0,1,10", "0,2,10", "0,4,20", "1,2,10", "1,4,20", "2,4,30", "3,4,8"}, File.ReadAllLines(aatPath))
-        Assert.Equal({"AZM_ID,NAME,POP,AZM_Area", "0,west,120,100", "1,east,80,100", "2,north,45,100", "3,island,7,4", "4,"""",0,-1"},
+        Assert.Equal({"0,1,10", "0,2,10", "0,4,20", "1,2,10", "1,4,20", "2,4,30", "3,4,8"}, File.ReadAllLines(Path.Combine(folder, "grid.aat")))
+        Assert.Equal({"AZM_ID,NAME,POP,AZM_Area", "0,west,120,100", "1,east,80,100", "2,""north, upper"",45,100", "3,island,7,4", "4,"""",0,-1"},
                      File.ReadAllLines(Path.Combine(folder, "grid.pat")))
     End Sub
 
