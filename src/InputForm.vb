@@ -1,6 +1,6 @@
 Public Class InputForm
 
-    Private Sub frm_Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub InputForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.txt_Version.Text = My.Application.Info.Version.ToString
     End Sub
@@ -9,15 +9,12 @@ Public Class InputForm
     ''' Button1's DialogResult is OK, so a modally shown form closes after this handler returns.
     ''' Both paths are passed exactly as typed, even when empty.
     ''' </summary>
-    Private Sub ClickHandler(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
-        Dim shpFilePath As String = tbx_ShpFilePath.Text
-        Dim aatFilePath As String = tbx_AATFilePath.Text
-
-        RunProcess(shpFilePath, aatFilePath)
+        RunProcess(tbx_ShpFilePath.Text, tbx_AATFilePath.Text)
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ShpFileChooser.Click
+    Private Sub btn_ShpFileChooser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ShpFileChooser.Click
         ' The result is ignored because the FileOk handler copies the chosen path.
         OpenFileDialog1.ShowDialog()
     End Sub
