@@ -80,14 +80,14 @@ Module MainModule
             startTime = Now
 
             Dim i As Integer
-            'Calculate bounding box areas
+            'Calculate areas, bounding boxes and boundaries
             UpdateStatus("Calculating MBRs")
             Dim MBRs(ShapeCount - 1) As GeoAPI.Geometries.IGeometry
             Dim Boundaries(ShapeCount - 1) As GeoAPI.Geometries.IGeometry
-            Dim MBRAreas(ShapeCount - 1) As Double
+            Dim ShapeAreas(ShapeCount - 1) As Double
 
             For i = 0 To ShapeCount - 1
-                MBRAreas(i) = shapes.Geometries(i).Area
+                ShapeAreas(i) = shapes.Geometries(i).Area
                 MBRs(i) = shapes.Geometries(i).Envelope()
                 Boundaries(i) = shapes.Geometries(i).Boundary
             Next
@@ -102,24 +102,24 @@ Module MainModule
             ReDim MBRs(0)
             ReDim Boundaries(0)
 
-            Dim Perimeter, BoundaryLen As Double
+            Dim SharedTotal, BoundaryLen As Double
 
             Dim j, q As Long
             Dim p As Integer
-            Dim intersects As GeoAPI.Geometries.IGeometry
-            Dim MBRIntersect As Double
+            Dim intersection As GeoAPI.Geometries.IGeometry
+            Dim SharedLen As Double
             Dim BoundaryDic As New Generic.Dictionary(Of Integer, Generic.Dictionary(Of Integer, Double))
 
             'Calculate contiguities
             UpdateStatus("Calculating Contiguity (AAT file)")
             For j = 0 To ShapeCount - 1
-                Perimeter = 0
+                SharedTotal = 0
                 UpdateStatus("Processing poly " & CStr(j + 1) & " of " & CStr(ShapeCount))
 
                 For q = 0 To ShapeCount - 1
                     ' Double.MinValue means no shared border, and -1 means the bounding boxes
                     ' overlap but the borders do not meet. The >= 0 test below drops both.
-                    MBRIntersect = Double.MinValue
+                    SharedLen = Double.MinValue
 
                     ' The pair key is always ordered smaller index, then larger, so both visits of
                     ' a pair find the same dictionary entry.
@@ -133,13 +133,13 @@ Module MainModule
 
                     ' A pair with j > q was measured earlier, when the outer loop was at q, and
                     ' stored under the smaller index first. Reading it back lets zone j's
-                    ' perimeter include that shared border without intersecting again.
+                    ' SharedTotal include that shared border without intersecting again.
                     If j > q Then
-                        'Can't just reuse the 'intersect' value later, we need to check whether it needs to be stored
+                        'Can't just reuse the 'intersection' value later, we need to check whether it needs to be stored
                         'in the dictionary. Also we want to check whether it is stored already
                         If BoundaryDic.ContainsKey(p) Then
                             If BoundaryDic.Item(p).ContainsKey(i) Then
-                                MBRIntersect = BoundaryDic.Item(p).Item(i)
+                                SharedLen = BoundaryDic.Item(p).Item(i)
                             End If
                         End If
 
@@ -147,29 +147,29 @@ Module MainModule
                         ' The cheap bounding-box test skips the exact intersection for zones that
                         ' cannot touch.
                         If mbrShps.Geometries(j).Intersects(mbrShps.Geometries(q)) Then
-                            intersects = shapes.Geometries(j).Intersection(shapes.Geometries(q))
-                            If intersects.IsEmpty Then
-                                MBRIntersect = -1
+                            intersection = shapes.Geometries(j).Intersection(shapes.Geometries(q))
+                            If intersection.IsEmpty Then
+                                SharedLen = -1
                             Else
-                                MBRIntersect = intersects.Length
+                                SharedLen = intersection.Length
                             End If
 
                             'Store in dictionary
                             If Not BoundaryDic.ContainsKey(p) Then
                                 BoundaryDic.Add(p, New Generic.Dictionary(Of Integer, Double))
                             End If
-                            BoundaryDic.Item(p).Add(i, MBRIntersect)
+                            BoundaryDic.Item(p).Add(i, SharedLen)
                         End If
 
                     End If
 
-                    If (MBRIntersect >= 0) Then
-                        Perimeter = Perimeter + MBRIntersect
+                    If (SharedLen >= 0) Then
+                        SharedTotal = SharedTotal + SharedLen
 
                         ' Each pair is written once, with the smaller id first, though it counts
                         ' toward both zones' perimeters.
                         If j < q Then
-                            AATWriter.WriteLine(CStr(j) & "," & CStr(q) & "," & CStr(MBRIntersect))
+                            AATWriter.WriteLine(CStr(j) & "," & CStr(q) & "," & CStr(SharedLen))
                         End If
                     End If
 
@@ -178,7 +178,7 @@ Module MainModule
                 ' The outer edge is the perimeter minus all shared borders. For example, a
                 ' perimeter of 100 with 60 shared gives 40, written against neighbour id
                 ' ShapeCount.
-                BoundaryLen = shapes.Geometries(j).Length - Perimeter
+                BoundaryLen = shapes.Geometries(j).Length - SharedTotal
 
                 ' Leftovers under 0.001% of the perimeter are treated as rounding and skipped. A
                 ' perimeter of 1000 needs more than 0.01 to be written.
@@ -203,47 +203,47 @@ Module MainModule
             Dim patPath As String = IO.Path.ChangeExtension(AATFilePath, "pat")
             PATWriter = New IO.StreamWriter(patPath)
 
-            Dim header As String = "AZM_ID,"
+            Dim line As String = "AZM_ID,"
 
             'Get the headers
             For Each f As GisSharpBlog.NetTopologySuite.IO.DbaseFieldDescriptor In DBFreader.GetHeader.Fields
-                header = header & f.Name & ","
+                line = line & f.Name & ","
             Next
-            header = header & "AZM_Area"
-            PATWriter.WriteLine(header)
+            line = line & "AZM_Area"
+            PATWriter.WriteLine(line)
 
             Dim row As ArrayList
             Dim col As String
             Dim rowCount As Integer = 0
 
             For Each row In DBFreader
-                header = CStr(rowCount) & ","
+                line = CStr(rowCount) & ","
                 For Each col In row
                     ' A value holding a comma is quoted, so it stays one column.
                     If InStr(col, ",") > 0 Then col = """" & col.Replace("""", """""") & """"
-                    header = header & col & ","
+                    line = line & col & ","
                 Next
                 ' rowCount indexes the shape areas, so DBF rows must be in the same order as the
                 ' shapes. Extra DBF rows throw, and the error is reported by the catch below.
-                header = header & CStr(MBRAreas(rowCount))
-                PATWriter.WriteLine(header)
+                line = line & CStr(ShapeAreas(rowCount))
+                PATWriter.WriteLine(line)
                 rowCount = rowCount + 1
             Next
 
             ' The final record has id ShapeCount, matching the outside zone in the AAT file. It
             ' has empty strings for character fields, 0 for other fields, and area -1.
-            header = CStr(ShapeCount) & ","
+            line = CStr(ShapeCount) & ","
             Dim m As Integer
             For m = 1 To DBFreader.GetHeader.NumFields
                 If DBFreader.GetHeader.Fields(m - 1).DbaseType = "C" Then
-                    header = header & """" & """" & ","
+                    line = line & """" & """" & ","
                 Else
-                    header = header & "0,"
+                    line = line & "0,"
                 End If
             Next
 
-            header = header & "-1"
-            PATWriter.WriteLine(header)
+            line = line & "-1"
+            PATWriter.WriteLine(line)
 
             PATWriter.Close()
 
