@@ -104,7 +104,7 @@ Module MainModule
 
             Dim SharedTotal, BoundaryLen As Double
 
-            Dim j, q As Long
+            Dim j, q As Integer
             Dim p As Integer
             Dim intersection As GeoAPI.Geometries.IGeometry
             Dim SharedLen As Double
@@ -124,11 +124,11 @@ Module MainModule
                     ' The pair key is always ordered smaller index, then larger, so both visits of
                     ' a pair find the same dictionary entry.
                     If j < q Then
-                        p = CInt(j)
-                        i = CInt(q)
+                        p = j
+                        i = q
                     Else
-                        p = CInt(q)
-                        i = CInt(j)
+                        p = q
+                        i = j
                     End If
 
                     ' A pair with j > q was measured earlier, when the outer loop was at q, and
@@ -251,8 +251,8 @@ Module MainModule
         Catch ex As Exception
             ShowAlert("Error during processing: " & ex.Message)
             ' The writers are closed here so an error still releases the output files.
-            If AATWriter Is Nothing = False Then AATWriter.Close()
-            If PATWriter Is Nothing = False Then PATWriter.Close()
+            If AATWriter IsNot Nothing Then AATWriter.Close()
+            If PATWriter IsNot Nothing Then PATWriter.Close()
         End Try
     End Sub
 
